@@ -261,6 +261,13 @@ Module FenveTra
         Loop
         IntToHex8 = temp
     End Function
+    Function MD5_bytes(ByRef Data() As Byte, ByRef Length As Integer) As String
+        ' The MD5 of the first Length bytes of Data, two hex digits a byte.
+        MD5_bytes = ""
+        For Each b As Byte In System.Security.Cryptography.MD5.Create().ComputeHash(Data, 0, Length)
+            MD5_bytes = MD5_bytes & IntToHex2(b)
+        Next
+    End Function
     Function RotBit(ByRef myval As Byte) As String
         Dim a As Byte
         Dim b As Byte
