@@ -79,14 +79,12 @@ Module FenveTra
         FrameCounter = 0
         StartAddr = FlashStart ''0x0800
 
-        MainForm.ProgressBar.Maximum = SenDatLenght
-        MainForm.ProgressBar.Value = 0
-
-        ' The cap is applied after the progress maximum is set, so the bar may not reach its end
-        ' for longer input.
         If SenDatLenght > &H1F3FF Then
             SenDatLenght = &H1F3FF
         End If
+
+        MainForm.ProgressBar.Maximum = SenDatLenght
+        MainForm.ProgressBar.Value = 0
 
         Do While FrameCounter < SenDatLenght
             ' DoEvents lets the form run its handlers, so AbortFlag can be cleared while the loop
@@ -107,8 +105,8 @@ Module FenveTra
             DataPacket(3) = (StartAddr And &HFF00) \ 256
             DataPacket(4) = (StartAddr And &HFF0000) \ 65536
 
-            ' DataBuff must hold at least FrameCounter + 132 bytes for every frame. With a length
-            ' of 200, the last frame still reads up to index 263.
+            ' DataBuff holds whole frames (ButtLOADF_Click sizes it so): with a length of 200, the
+            ' last frame reads up to index 263, where the tail is zeros.
             For i = 0 To 131
                 DataPacket(i + 5) = DataBuff(i + FrameCounter)
             Next i
@@ -127,8 +125,7 @@ Module FenveTra
             ' address &H880.
             FrameCounter += BlockLen
             StartAddr += FBlockLen
-            ' The last frame can push FrameCounter past the maximum, which was set from the
-            ' uncapped length. Min keeps Value within range.
+            ' The last frame can push FrameCounter past the maximum. Min keeps Value within range.
             MainForm.ProgressBar.Value = Math.Min(FrameCounter, MainForm.ProgressBar.Maximum)
 
         Loop

@@ -210,7 +210,7 @@ CoreError:
 		Next i
 		
 		BuffL = BuffLen(0) * 65536 + BuffLen(1) * 256 + BuffLen(2)
-		ReDim DataBuff(BuffL)
+		ReDim DataBuff(((BuffL + 131) \ 132) * 132) ' whole 132-byte frames, the last one padded with zeros
 		
 		For i = 0 To BuffL - 1
 			FileGet(1, bytArray)
