@@ -117,6 +117,7 @@
         Me.MainMenu1.Name = "MainMenu1"
         Me.MainMenu1.Size = New System.Drawing.Size(434, 24)
         Me.MainMenu1.TabIndex = 2
+        Me.MainMenu1.Visible = False
         '
         'M_PortSettings
         '
@@ -124,7 +125,6 @@
         Me.M_PortSettings.Name = "M_PortSettings"
         Me.M_PortSettings.Size = New System.Drawing.Size(78, 20)
         Me.M_PortSettings.Text = "PortSettings"
-        Me.M_PortSettings.Visible = False
         '
         '_M_FPPort_1
         '
@@ -190,7 +190,6 @@
         Me.M_BitRateSettings.Name = "M_BitRateSettings"
         Me.M_BitRateSettings.Size = New System.Drawing.Size(97, 20)
         Me.M_BitRateSettings.Text = "BitRatetSettings"
-        Me.M_BitRateSettings.Visible = False
         '
         '_M_FPBaud_1
         '

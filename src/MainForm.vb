@@ -115,6 +115,7 @@ Friend Class MainForm
 			
 		Else
 			Timer1.Enabled = False
+			AbortFlag = 0
 			ListBox.Items.Add(("Abort"))
 			GoTo err_
 		End If

@@ -107,4 +107,15 @@ Public Class BoxJobTests
                    End Sub)
         Next
     End Sub
+
+    <Fact>
+    Sub DisconnectAbortsAnUpdate()
+        OnForm(Sub(form)
+                   ' Pressed at the first "Writing: ..." on the status bar.
+                   AddHandler form._StatusBar1_Panel2.TextChanged,
+                       Sub() If form.ButtCONECT.Text = "Disconnect" Then form.ButtCONECT.PerformClick()
+                   UpdateWith(form, RandomData(10 * 132))
+                   Assert.Contains("Write error ...stat:-100", Lines(form))
+               End Sub)
+    End Sub
 End Class
