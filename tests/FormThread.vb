@@ -8,8 +8,8 @@ Imports System.Threading
 Module FormThread
     Public ReadOnly IniPath As String = Path.Combine(Path.GetDirectoryName(GetType(Global.RalmeNia.MainForm).Assembly.Location), "RalmeNia.INI")
 
-    ' Writes RalmeNia.INI, or deletes it when lines is empty; then shows the default MainForm,
-    ' runs body on it and closes it.
+    ' Writes RalmeNia.INI from iniLines, or deletes it when there are none; then shows the default
+    ' MainForm, runs body on it and closes it.
     Sub OnForm(body As Action(Of Global.RalmeNia.MainForm), ParamArray iniLines() As String)
         Dim failure As Exception = Nothing
         File.Delete(IniPath)
