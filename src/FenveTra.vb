@@ -72,8 +72,8 @@ Module FenveTra
 
         AbortFlag = 1
 
-        ' Returns 1 when every frame is sent, a negative reply code when a send fails, and -100
-        ' when aborted.
+        ' Returns 1 when every frame is sent, 0 or a negative reply code when a send gets no reply
+        ' or fails, and -100 when aborted.
         WriteRangeDevMem = 1
 
         FrameCounter = 0
@@ -111,10 +111,10 @@ Module FenveTra
                 DataPacket(i + 5) = DataBuff(i + FrameCounter)
             Next i
 
-            ' Sends 137 bytes, which is exactly DataPacket(0) to DataPacket(136). A negative reply
-            ' ends the write and becomes the return value.
+            ' Sends 137 bytes, which is exactly DataPacket(0) to DataPacket(136). No reply (0) or a
+            ' negative one ends the write and becomes the return value.
             Responformat = SendGetPacket(PicBootS.PortHandle, DataPacket(0), BlockLen + 5, 10)
-            If Responformat < 0 Then
+            If Responformat <= 0 Then
                 WriteRangeDevMem = Responformat
                 Exit Do
             End If
@@ -218,7 +218,7 @@ Module FenveTra
         myInt = CInt(MyInteger)
         MySStr = Hex(myInt)
         If Len(MySStr) > myWid Then
-            Dec2Hex = Mid(MySStr, Len(MySStr) - myWid, myWid)
+            Dec2Hex = Mid(MySStr, Len(MySStr) - myWid + 1, myWid)
         Else
             ' Pads to the width, so 255 with width 4 gives "00FF".
             Do While Len(MySStr) <> myWid

@@ -3,8 +3,8 @@
    program's folder.
    The box sits on the port named by BOXBOOT_PORT (COM1 when unset) and talks at BOXBOOT_BITRATE
    (115200 when unset); on another port or bit rate nothing answers. A pulse on RTS puts it in its
-   boot loader, which then shows on CTS. When BOXBOOT_FLASH names a file, CloseBOX writes the
-   box's flash into it. */
+   boot loader, which then shows on CTS. While BOXBOOT_OFF is set, the box is switched off and
+   answers no packet. When BOXBOOT_FLASH names a file, CloseBOX writes the box's flash into it. */
 #include <stdio.h>
 #include <stdlib.h>
 #include <string.h>
@@ -103,7 +103,7 @@ short SendGetPacket(int h, unsigned char *packet, short count, short limit)
 
     if (!valid(h))
         return -1;
-    if (!port[h - 1].wired || count < 1)
+    if (!port[h - 1].wired || getenv("BOXBOOT_OFF") || count < 1)
         return 0;
     switch (packet[0]) {
     case 0: /* version 9.7: minor, then major */

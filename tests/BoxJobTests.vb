@@ -108,14 +108,30 @@ Public Class BoxJobTests
         Next
     End Sub
 
+    ' Disconnect pressed, or the box switched off, at the first "Writing: ..." on the status bar.
     <Fact>
-    Sub DisconnectAbortsAnUpdate()
+    Sub AnUpdateStoppedMidwayIsAWriteError()
         OnForm(Sub(form)
-                   ' Pressed at the first "Writing: ..." on the status bar.
                    AddHandler form._StatusBar1_Panel2.TextChanged,
                        Sub() If form.ButtCONECT.Text = "Disconnect" Then form.ButtCONECT.PerformClick()
                    UpdateWith(form, RandomData(10 * 132))
                    Assert.Contains("Write error ...stat:-100", Lines(form))
                End Sub)
+        Try
+            OnForm(Sub(form)
+                       AddHandler form._StatusBar1_Panel2.TextChanged,
+                           Sub() Environment.SetEnvironmentVariable("BOXBOOT_OFF", "1")
+                       UpdateWith(form, RandomData(10 * 132))
+                       Assert.Contains("Write error ...stat:0", Lines(form))
+                   End Sub)
+        Finally
+            Environment.SetEnvironmentVariable("BOXBOOT_OFF", Nothing)
+        End Try
+    End Sub
+
+    <Fact>
+    Sub Dec2HexKeepsTheLowOrderDigits()
+        Assert.Equal("BC", Global.RalmeNia.FenveTra.Dec2Hex(&HABC, 2))
+        Assert.Equal("00FF", Global.RalmeNia.FenveTra.Dec2Hex(255, 4))
     End Sub
 End Class
