@@ -128,6 +128,7 @@ err_:
 		Timer1.Enabled = False
 		Timer2.Enabled = False
 		StopFlag = True
+		Call Set_RTS(PicBootS.PortHandle)
 		If PicBootS.PortHandle > 0 Then
 			CloseBOX(PicBootS.PortHandle)
 			PicBootS.PortHandle = 0
@@ -135,7 +136,6 @@ err_:
 		ButtCONECT.Text = "Connect"
 		ButtLOADF.Enabled = False
 		ButtUPDATE.Enabled = False
-		Call Set_RTS(PicBootS.PortHandle)
 Exit Sub
 		
 CoreError: 
@@ -178,7 +178,7 @@ CoreError:
 			.Filter = "BOX Update file (*.buf)|*.buf"
 			
 			'...create the Open dialog
-			.ShowDialog()
+			If .ShowDialog() <> DialogResult.OK Then Exit Sub
 		End With
 		On Error GoTo 0
 		
@@ -196,6 +196,7 @@ CoreError:
 		ListBox.Items.Add(("Check File ....."))
 		
 		System.Windows.Forms.Application.DoEvents()
+		On Error GoTo FileError
 		FileOpen(1, FilePath, OpenMode.Binary, OpenAccess.Read)
 		
 		ReDim MD5(16)
@@ -238,6 +239,10 @@ CoreError:
 		End If
 		System.Windows.Forms.Application.DoEvents()
 		
+		Exit Sub
+FileError: 
+		FileClose(1)
+		ListBox.Items.Add(("Wrong input file !!!"))
 		Exit Sub
 DialogError: 
 		On Error GoTo 0
@@ -300,6 +305,7 @@ DialogError:
 		ButtLOADF.Enabled = True
 		ButtEXIT.Enabled = True
 		StopFlag = True
+		Call Set_RTS(PicBootS.PortHandle)
 		If PicBootS.PortHandle > 0 Then
 			CloseBOX(PicBootS.PortHandle)
 			PicBootS.PortHandle = 0
@@ -307,7 +313,6 @@ DialogError:
 		
 		ButtCONECT.Text = "Connect"
 		ButtUPDATE.Enabled = False
-		Call Set_RTS(PicBootS.PortHandle)
 		
 		Call Beep()
 		Call Beep()
@@ -450,6 +455,7 @@ CoreError:
 	Private Sub StopActiveLOOP()
 		
 		StopFlag = True
+		Call Set_RTS(PicBootS.PortHandle)
 		If PicBootS.PortHandle > 0 Then
 			CloseBOX(PicBootS.PortHandle)
 			PicBootS.PortHandle = 0
@@ -457,7 +463,6 @@ CoreError:
 		ButtCONECT.Text = "Connect"
 		ButtLOADF.Enabled = False
 		ButtUPDATE.Enabled = False
-		Call Set_RTS(PicBootS.PortHandle)
 		ListBox.Items.Clear()
 		ListBox.Items.Add(("Timeout . . ."))
 		ListBox.Items.Add(("Turn OFF box ,and try connect again . . ."))
