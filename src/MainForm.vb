@@ -161,7 +161,7 @@ CoreError:
 	End Sub
 	
 	Private Sub ButtLOADF_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtLOADF.Click
-		Dim bytArray As Byte
+		Dim bytValue As Byte
 		Dim i As Integer
 		
 		Dim DataFlag As Boolean
@@ -203,20 +203,20 @@ CoreError:
 		ReDim BuffLen(2)
 		
 		For i = 0 To 15
-			FileGet(1, bytArray)
-			MD5(i) = bytArray
+			FileGet(1, bytValue)
+			MD5(i) = bytValue
 		Next i
 		For i = 0 To 2
-			FileGet(1, bytArray)
-			BuffLen(i) = bytArray
+			FileGet(1, bytValue)
+			BuffLen(i) = bytValue
 		Next i
 		
 		BuffL = BuffLen(0) * 65536 + BuffLen(1) * 256 + BuffLen(2)
 		ReDim DataBuff(((BuffL + 131) \ 132) * 132) ' whole 132-byte frames, the last one padded with zeros
 		
 		For i = 0 To BuffL - 1
-			FileGet(1, bytArray)
-			DataBuff(i) = bytArray
+			FileGet(1, bytValue)
+			DataBuff(i) = bytValue
 		Next i
 		
 		FileClose(1)
@@ -324,7 +324,7 @@ err_:
 	Private Sub MainForm_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
 		Dim ini_Temp As Object
 		Dim Ash As String
-		Dim Path As New VB6.FixedLengthString(120)
+		Dim IniValue As New VB6.FixedLengthString(120)
 		
 		ButtCONECT.Enabled = False
 		
@@ -336,12 +336,12 @@ err_:
 		'Read setings from ini file
 		
 		IniFile = MakePath(My.Application.Info.DirectoryPath, My.Application.Info.AssemblyName & ".INI")
-		ini_Temp = GetPrivateProfileString("Def_SET", "COMM", "", Path.Value, Len(Path.Value), IniFile)
+		ini_Temp = GetPrivateProfileString("Def_SET", "COMM", "", IniValue.Value, Len(IniValue.Value), IniFile)
 		Ash = CStr(ini_Temp)
 		If CDbl(Ash) < 4 Then
 			PicBootS.CommPort = "COM1"
 		Else
-			PicBootS.CommPort = VB.Left(Path.Value, CInt(Ash))
+			PicBootS.CommPort = VB.Left(IniValue.Value, CInt(Ash))
 		End If
 		If CDbl(Ash) > 4 Then
 			'Retrieve COMPORT index number from string
@@ -352,12 +352,12 @@ err_:
 		End If
 		
 		
-		ini_Temp = GetPrivateProfileString("Def_SET", "SPEED", "", Path.Value, Len(Path.Value), IniFile)
+		ini_Temp = GetPrivateProfileString("Def_SET", "SPEED", "", IniValue.Value, Len(IniValue.Value), IniFile)
 		Ash = CStr(ini_Temp)
 		If CDbl(Ash) <> 5 Then
 			PicBootS.BitRate = 115200
 		Else
-			PicBootS.BitRate = Val(VB.Left(Path.Value, CInt(Ash)))
+			PicBootS.BitRate = Val(VB.Left(IniValue.Value, CInt(Ash)))
 		End If
 		
 		
@@ -373,12 +373,12 @@ err_:
 		End Select
 		
 		
-		ini_Temp = GetPrivateProfileString("Def_SET", "PATH", "", Path.Value, Len(Path.Value), IniFile)
+		ini_Temp = GetPrivateProfileString("Def_SET", "PATH", "", IniValue.Value, Len(IniValue.Value), IniFile)
 		Ash = CStr(ini_Temp)
 		If CDbl(Ash) = 0 Then
 			FilePath = "c:\"
 		Else
-			FilePath = VB.Left(Path.Value, CInt(Ash))
+			FilePath = VB.Left(IniValue.Value, CInt(Ash))
 		End If
 		
 		On Error GoTo CoreError
@@ -470,7 +470,7 @@ CoreError:
 		
 	End Sub
 	
-	Private Sub _StatusBar1_Panel3_MouseUp1(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles _StatusBar1_Panel3.MouseUp
+	Private Sub _StatusBar1_Panel3_MouseUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles _StatusBar1_Panel3.MouseUp
 		If e.Button = System.Windows.Forms.MouseButtons.Right Then
 			M_PortSettings.ShowDropDown()
 		End If
