@@ -139,7 +139,7 @@ err_:
 Exit Sub
 		
 CoreError: 
-		StatusBar1.Items(1).Text = ("Core error:  " & Err.Description)
+		StatusBar1.Items(PANEL_STATUS).Text = ("Core error:  " & Err.Description)
 		Err.Clear()
 		
 	End Sub
@@ -395,7 +395,7 @@ err_:
 			ListBox.Items.Add((" supported !!! .Please download ")) 
 			ListBox.Items.Add((" latest version BOXboot.dll from ")) 
 			ListBox.Items.Add((" www.updates.example"))
-			StatusBar1.Items(1).Text = ("BOXboot.dll version is not supported ! ! !")
+			StatusBar1.Items(PANEL_STATUS).Text = ("BOXboot.dll version is not supported ! ! !")
 			Exit Sub
 		Else
 			ButtCONECT.Enabled = True
@@ -404,7 +404,7 @@ err_:
 		Exit Sub
 		
 CoreError: 
-		StatusBar1.Items(1).Text = ("Core error:  " & Err.Description)
+		StatusBar1.Items(PANEL_STATUS).Text = ("Core error:  " & Err.Description)
 		Err.Clear()
 		
 	End Sub
@@ -432,7 +432,7 @@ CoreError:
 		
 		
 		PicBootS.BitRate = CInt(M_FPBaud.Item(Index).Text)
-		StatusBar1.Items(3).Text = M_FPBaud.Item(Index).Text
+		StatusBar1.Items(PANEL_BITRATE).Text = M_FPBaud.Item(Index).Text
 		
 	End Sub
 	
@@ -448,7 +448,7 @@ CoreError:
 		M_FPPort.Item(7).Checked = Not (Index <> 7)
 		M_FPPort.Item(8).Checked = Not (Index <> 8)
 		PicBootS.CommPort = M_FPPort.Item(Index).Text
-		StatusBar1.Items(2).Text = M_FPPort.Item(Index).Text
+		StatusBar1.Items(PANEL_PORT).Text = M_FPPort.Item(Index).Text
 		
 	End Sub
 	
