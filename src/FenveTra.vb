@@ -269,9 +269,9 @@ Module FenveTra
         Dim a As Byte
         Dim b As Byte
         ' Swaps the nibbles, so &H3C gives "C3". The mask makes the division by 16 exact.
-        a = CByte((CShort(myval) And &HF0S) / 16)
-        b = CByte((CShort(myval) And &HFS) * 16)
-        RotBit = IntToHex2(CByte(a + b))
+        a = CByte((myval And &HF0S) / 16)
+        b = CByte((myval And &HFS) * 16)
+        RotBit = IntToHex2(a + b)
     End Function
 
     Function LongToInteger(ByRef X As Integer) As Short

@@ -322,7 +322,6 @@ err_:
 	End Sub
 	
 	Private Sub MainForm_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
-		Dim ini_Temp As Object
 		Dim Ash As String
 		Dim IniValue As New VB6.FixedLengthString(120)
 		
@@ -336,8 +335,7 @@ err_:
 		'Read setings from ini file
 		
 		IniFile = MakePath(My.Application.Info.DirectoryPath, My.Application.Info.AssemblyName & ".INI")
-		ini_Temp = GetPrivateProfileString("Def_SET", "COMM", "", IniValue.Value, Len(IniValue.Value), IniFile)
-		Ash = CStr(ini_Temp)
+		Ash = CStr(GetPrivateProfileString("Def_SET", "COMM", "", IniValue.Value, Len(IniValue.Value), IniFile))
 		If CDbl(Ash) < 4 Then
 			PicBootS.CommPort = "COM1"
 		Else
@@ -352,8 +350,7 @@ err_:
 		End If
 		
 		
-		ini_Temp = GetPrivateProfileString("Def_SET", "SPEED", "", IniValue.Value, Len(IniValue.Value), IniFile)
-		Ash = CStr(ini_Temp)
+		Ash = CStr(GetPrivateProfileString("Def_SET", "SPEED", "", IniValue.Value, Len(IniValue.Value), IniFile))
 		If CDbl(Ash) <> 5 Then
 			PicBootS.BitRate = 115200
 		Else
@@ -363,18 +360,17 @@ err_:
 		
 		Select Case PicBootS.BitRate
 			Case 19200
-				Call M_FPBaud_Click(M_FPBaud.Item(CShort(1)), New System.EventArgs())
+				Call M_FPBaud_Click(M_FPBaud.Item(1), New System.EventArgs())
 			Case 38400
-				Call M_FPBaud_Click(M_FPBaud.Item(CShort(2)), New System.EventArgs())
+				Call M_FPBaud_Click(M_FPBaud.Item(2), New System.EventArgs())
 			Case 57600
-				Call M_FPBaud_Click(M_FPBaud.Item(CShort(3)), New System.EventArgs())
+				Call M_FPBaud_Click(M_FPBaud.Item(3), New System.EventArgs())
 			Case 115200
-				Call M_FPBaud_Click(M_FPBaud.Item(CShort(4)), New System.EventArgs())
+				Call M_FPBaud_Click(M_FPBaud.Item(4), New System.EventArgs())
 		End Select
 		
 		
-		ini_Temp = GetPrivateProfileString("Def_SET", "PATH", "", IniValue.Value, Len(IniValue.Value), IniFile)
-		Ash = CStr(ini_Temp)
+		Ash = CStr(GetPrivateProfileString("Def_SET", "PATH", "", IniValue.Value, Len(IniValue.Value), IniFile))
 		If CDbl(Ash) = 0 Then
 			FilePath = "c:\"
 		Else
@@ -424,10 +420,10 @@ CoreError:
 	Public Sub M_FPBaud_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles M_FPBaud.Click
 		Dim Index As Short = M_FPBaud.GetIndex(eventSender)
 		
-		M_FPBaud.Item(1).Checked = Not (Index <> 1)
-		M_FPBaud.Item(2).Checked = Not (Index <> 2)
-		M_FPBaud.Item(3).Checked = Not (Index <> 3)
-		M_FPBaud.Item(4).Checked = Not (Index <> 4)
+		M_FPBaud.Item(1).Checked = (Index = 1)
+		M_FPBaud.Item(2).Checked = (Index = 2)
+		M_FPBaud.Item(3).Checked = (Index = 3)
+		M_FPBaud.Item(4).Checked = (Index = 4)
 		
 		
 		
@@ -439,14 +435,14 @@ CoreError:
 	Public Sub M_FPPort_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles M_FPPort.Click
 		Dim Index As Short = M_FPPort.GetIndex(eventSender)
 		
-		M_FPPort.Item(1).Checked = Not (Index <> 1)
-		M_FPPort.Item(2).Checked = Not (Index <> 2)
-		M_FPPort.Item(3).Checked = Not (Index <> 3)
-		M_FPPort.Item(4).Checked = Not (Index <> 4)
-		M_FPPort.Item(5).Checked = Not (Index <> 5)
-		M_FPPort.Item(6).Checked = Not (Index <> 6)
-		M_FPPort.Item(7).Checked = Not (Index <> 7)
-		M_FPPort.Item(8).Checked = Not (Index <> 8)
+		M_FPPort.Item(1).Checked = (Index = 1)
+		M_FPPort.Item(2).Checked = (Index = 2)
+		M_FPPort.Item(3).Checked = (Index = 3)
+		M_FPPort.Item(4).Checked = (Index = 4)
+		M_FPPort.Item(5).Checked = (Index = 5)
+		M_FPPort.Item(6).Checked = (Index = 6)
+		M_FPPort.Item(7).Checked = (Index = 7)
+		M_FPPort.Item(8).Checked = (Index = 8)
 		PicBootS.CommPort = M_FPPort.Item(Index).Text
 		StatusBar1.Items(PANEL_PORT).Text = M_FPPort.Item(Index).Text
 		
