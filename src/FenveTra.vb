@@ -63,12 +63,9 @@ Module FenveTra
 
         Dim DataPacket(136) As Byte
         Dim StartAddr As Integer
-        Dim StartAddr1 As Byte
         Dim i As Byte
         Dim FrameCounter As Integer
         Dim Responformat As Short
-        Dim nL As Short
-        Dim j As Integer
 
         AbortFlag = 1
 
@@ -133,7 +130,6 @@ Module FenveTra
     End Function
 
     Function ReadVersion() As String
-        Dim i As Byte
         Dim Packet(10) As Byte
         Dim Rdata As Short
 
@@ -155,8 +151,6 @@ Module FenveTra
     End Function
 
     Function EraseMem() As Short
-        Dim i As Byte
-
         Dim Packet(10) As Byte
         Dim Rdata As Short
 
@@ -172,8 +166,6 @@ Module FenveTra
     End Function
 
     Function CRC_FLASH() As String
-        Dim i As Byte
-
         Dim Packet(10) As Byte
         Dim Rdata As Short
 

@@ -168,7 +168,6 @@ CoreError:
 		Dim MD5_LINE As Byte
 		Dim MD5What As Byte
 		Dim MD5_File As String
-		Dim buf(15) As Byte
 		
 		ButtUPDATE.Enabled = False
 		With CommonDialog1
